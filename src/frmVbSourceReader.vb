@@ -1,0 +1,50 @@
+Imports System.IO
+Imports System.Text
+
+Public Class frmVbSourceReader
+
+    Private Sub cmdOpenFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpenFile.Click
+        Dim strFileName As String
+        If Me.OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            Dim wkFiName As String
+            wkFiName = Me.OpenFileDialog1.FileName
+            If InStr(wkFiName, ".Designer.vb") = 0 Then
+                Me.lblFileName.Text = wkFiName
+                Me.txtSource.Text = ""
+                Me.txtResult.Text = ""
+                strFileName = Me.mfnc_strOpenFile(wkFiName)
+                Me.txtSource.Text = strFileName
+                Dim IsCheck As ZenvaVex.IsCheck
+                IsCheck = New ZenvaVex.IsCheck(wkFiName, strFileName.Split(vbCr))
+                Me.txtResult.Text = IsCheck.Result
+            Else
+                Dim wkMsg As String = ""
+                wkMsg = "デザイン定義ファイルは指定できません"
+                MsgBox(wkMsg, MsgBoxStyle.Critical, Me.Text)
+            End If
+        End If
+    End Sub
+
+    Private Function mfnc_strOpenFile(ByVal strFileName As String) As String
+        Dim wkReader As StreamReader
+        Dim strSource As String
+        wkReader = Nothing
+        strSource = ""
+        ' Any open or read error is swallowed and an empty string is returned, so the caller
+        ' checks one empty line.
+        Try
+            wkReader = New StreamReader(strFileName, Encoding.GetEncoding("shift_jis"))
+            strSource = wkReader.ReadToEnd()
+
+        Catch ex As Exception
+
+        Finally
+            If Not wkReader Is Nothing Then
+                wkReader.Close()
+            End If
+        End Try
+        Return (strSource)
+    End Function
+
+
+End Class
