@@ -258,6 +258,14 @@ Public Class IsCheck
                                 m_objFileInfo.SubName(intIndexN).ProcedureName += strLineString
                                 m_objStatus = IsStatus.IsSub
                             End If
+                        Case IsStatus.IsPropertyName
+                            intIndexN = m_objFileInfo.PropertyName.Length - 1
+                            If Mid(strLineString, strLineString.Length, 1) = "_" Then
+                                m_objFileInfo.PropertyName(intIndexN).ProcedureName += Mid(strLineString, 1, strLineString.Length - 1)
+                            Else
+                                m_objFileInfo.PropertyName(intIndexN).ProcedureName += strLineString
+                                m_objStatus = IsStatus.IsProperty
+                            End If
                         Case IsStatus.IsProperty
                             If InStr(strLineString, "End Property") > 0 Then
                                 m_objStatus = IsStatus.IsNone
@@ -362,7 +370,7 @@ Public Class IsCheck
                 ReDim strBuf(0)
                 For intI = 0 To strSortValue.Length - 1
                     If intI = 0 Then
-                        strBuf(intI) = strSortValue(0)
+                        strBuf(intI) = strSortValue(0).Replace(" (", "(").Replace(" )", ")")
                     Else
                         ReDim Preserve strBuf(strBuf.Length)
                         blnCheck = False
