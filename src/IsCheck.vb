@@ -190,6 +190,9 @@ Public Class IsCheck
             Dim intIndexN As Integer = 0
             Dim intI As Integer
             Dim strEnumDetail() As String
+            Dim blnBody As Boolean = False
+            Dim objOpen() As ParameterInfo
+            Dim strSignature As String
 
             For intI = 0 To strValues.Length - 1
                 ' Everything after the first apostrophe is dropped as a comment, and lines left
@@ -202,6 +205,24 @@ Public Class IsCheck
                     ' other states consume the body of a Function, Sub, Property, Enum or
                     ' Structure, or the continuation lines of a signature, until the matching end
                     ' line. Declarations inside those bodies are therefore never recorded.
+                    ' A declaration without a body has no end line: a MustOverride, Declare or
+                    ' Delegate Function or Sub, or a Property whose next line opens no Get or Set,
+                    ' such as an auto-implemented one. The first line after such a signature
+                    ' closes it and is classified from IsNone.
+                    If m_objStatus = IsStatus.IsFunction Or m_objStatus = IsStatus.IsSub Or m_objStatus = IsStatus.IsProperty Then
+                        If blnBody = False Then
+                            If m_objStatus = IsStatus.IsProperty Then
+                                blnBody = (" " & strLineString.Split("(")(0).Trim()) Like "* [GS]et"
+                            Else
+                                objOpen = If(m_objStatus = IsStatus.IsFunction, m_objFileInfo.FunctionName, m_objFileInfo.SubName)
+                                strSignature = " " & objOpen(objOpen.Length - 1).ProcedureName
+                                blnBody = InStr(strSignature, " MustOverride ") = 0 And InStr(strSignature, " Declare ") = 0 And InStr(strSignature, " Delegate ") = 0
+                            End If
+                            If blnBody = False Then m_objStatus = IsStatus.IsNone
+                        End If
+                    Else
+                        blnBody = False
+                    End If
                     Select Case m_objStatus
                         Case IsStatus.IsNone
                             If IsImports(strLineString) = True Then
@@ -294,11 +315,9 @@ Public Class IsCheck
                                 If strEnumDetail.Length > 2 Then
                                     ' Only the token right after "=" is read. Members without it
                                     ' count on from the previous value. Example: "A", "B = 5", "C"
-                                    ' give 0, 5, 6, because IsEnum starts the count at -1. If CInt
-                                    ' cannot convert the token, e.g. another member's name, the
-                                    ' exception reaches the outer Catch, which ends parsing of the
-                                    ' whole file without sorting.
-                                    m_intEnumValue = CInt(strEnumDetail(2))
+                                    ' give 0, 5, 6, because IsEnum starts the count at -1. Val reads
+                                    ' a token that is not a number, e.g. another member's name, as 0.
+                                    m_intEnumValue = Val(strEnumDetail(2))
                                 Else
                                     m_intEnumValue += 1
                                 End If
@@ -547,8 +566,9 @@ Public Class IsCheck
             End Try
 
             ' Parameter is still Nothing only when parsing above threw, for example on a
-            ' declaration with no "(" at all, where intB is 0 and Mid rejects it. The result is
-            ' then a ParameterInfo with no fields set.
+            ' declaration with no "(" at all, where intB is 0 and Mid rejects it. The entry then
+            ' keeps its name and gets no parameter rows.
+            If objProcedureValue.Parameter Is Nothing Then objProcedureValue.Parameter = New String() {""}
             If Not objProcedureValue.Parameter Is Nothing Then
                 Dim intI As Integer
 

@@ -26,6 +26,7 @@ Public Class IsCheckTests
             "        Red",
             "        Green = 5",
             "        Blue",
+            "        Default = Red",
             "    End Enum",
             "    Public Structure Point",
             "        Public X As Integer",
@@ -58,7 +59,7 @@ Public Class IsCheckTests
             Line & Lines("[ Variable ]", " ■ Private m_strName As String") &
             Line & Lines("[ Constant ]", " ■ Public Const MAX_COUNT As Integer = 10") &
             Line & Lines("[ Structure ]", " ■ Public Structure Point", "   > Public X As Integer", "   > Public Y As Integer") &
-            Line & Lines("[ Enum ]", " ■ Public Enum Colour", "   > Red = 0", "   > Green = 5", "   > Blue = 6") &
+            Line & Lines("[ Enum ]", " ■ Public Enum Colour", "   > Red = 0", "   > Green = 5", "   > Blue = 6", "   > Default = 0") &
             Line & Lines("[ Function ]", " ■ Public Function Join() As String", "   > ByVal a As String", "   > ByVal b As String") &
             Line & Lines("[ Sub ]", " ■ Public Sub Clear()", "   > ByVal blnAll As Boolean", " ■ Public Sub Done()") &
             Line & Lines("[ Property ]", " ■ Public ReadOnly Property Item() As String", "   > ByVal index As Integer", "   > ByVal name As String"),
@@ -88,6 +89,14 @@ Public Class IsCheckTests
     Public Sub Result_SplitsEachShapeOfSignature()
         Dim strReport As String = Report(
             "Public Class Shapes",
+            "    Public Property Name As String",
+            "    Public Delegate Sub Handler(ByVal s As Object)",
+            "    Public MustOverride Function Area() As Double",
+            "    Public Sub Main",
+            "    End Sub",
+            "    Public Sub Wide(ByVal a As Integer,",
+            "                    ByVal b As Integer)",
+            "    End Sub",
             "    Public ReadOnly Property Count As Integer",
             "        Get",
             "            Return 0",
@@ -99,12 +108,15 @@ Public Class IsCheckTests
             "    End Sub",
             "    Public Sub Empty()",
             "    End Sub",
+            "    Private m_intLast As Integer",
             "End Class")
         Assert.Equal(Lines("[ FileName ] : Sample.vb") &
             Line & Lines("[ Class ]", " ■ Public Class Shapes") &
-            Line & Lines("[ Function ]", " ■ Public Function Bytes() As Byte()", "   > ByVal intSize As Integer") &
-            Line & Lines("[ Sub ]", " ■ Private Sub Form_Load() Handles MyBase.Load", "   > ByVal sender As Object", "   > ByVal e As EventArgs", " ■ Public Sub Empty()") &
-            Line & Lines("[ Property ]", " ■ Public ReadOnly Property Count As Integer"),
+            Line & Lines("[ Variable ]", " ■ Private m_intLast As Integer") &
+            Line & Lines("[ Function ]", " ■ Public Function Bytes() As Byte()", "   > ByVal intSize As Integer", " ■ Public MustOverride Function Area() As Double") &
+            Line & Lines("[ Sub ]", " ■ Private Sub Form_Load() Handles MyBase.Load", "   > ByVal sender As Object", "   > ByVal e As EventArgs",
+                         " ■ Public Delegate Sub Handler()", "   > ByVal s As Object", " ■ Public Sub Empty()", " ■ Public Sub Main", " ■ Public Sub Wide(ByVal a As Integer,") &
+            Line & Lines("[ Property ]", " ■ Public Property Name As String", " ■ Public ReadOnly Property Count As Integer"),
             strReport)
     End Sub
 End Class
