@@ -30,14 +30,14 @@ Public Class frmVbSourceReader
         Dim strSource As String
         wkReader = Nothing
         strSource = ""
-        ' Any open or read error is swallowed and an empty string is returned, so the caller
-        ' checks one empty line.
+        ' Any open or read error is shown in a critical message box and an empty string is
+        ' returned, so the caller checks one empty line.
         Try
             wkReader = New StreamReader(strFileName, Encoding.GetEncoding("shift_jis"))
             strSource = wkReader.ReadToEnd()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
         Finally
             If Not wkReader Is Nothing Then
                 wkReader.Close()
