@@ -530,19 +530,31 @@ Public Class IsCheck
             Dim strString As String
             strString = objProcedureValue.ProcedureName
             intA = InStr(strString, "(")
-            ' intB is the last ")" before the final two characters, so an array return type ending
-            ' in "()" is not taken as the end of the parameter list. Example: in "Function F(a As
-            ' Integer) As Byte()", intB points at the ")" after Integer.
-            intB = InStrRev(Mid(strString, 1, strString.Length - 2), ")")
+            ' A "(" after " As " opens a type such as "As List(Of String)", not a parameter list.
+            If InStr(Mid(strString, 1, intA), " As ") > 0 Then intA = 0
+            ' intB is the ")" that closes the list opened at intA, found by counting the pairs
+            ' nested in it, so neither "x() As Integer" inside it nor a return type such as "As
+            ' Byte()" or "As List(Of String)" after it is taken for its end. It stays 0 when there
+            ' is no list or the list is not closed on this line.
+            If intA > 0 Then
+                Dim intC As Integer
+                Dim intDepth As Integer = 0
+                For intC = intA To strString.Length
+                    If Mid(strString, intC, 1) = "(" Then intDepth += 1
+                    If Mid(strString, intC, 1) = ")" Then intDepth -= 1
+                    If intDepth = 0 Then
+                        intB = intC
+                        Exit For
+                    End If
+                Next intC
+            End If
 
-            ' Three shapes are told apart. Text ending in ")" but not "()" has no return type
-            ' after the list, and neither does a Sub ending in "()". A Property with no "(" before
-            ' its last two characters has no list. Anything else has a return type after the
-            ' closing parenthesis.
+            ' Three shapes are told apart. A list that closes at the end of the text has no return
+            ' type after it. A Property with no "(" before its last two characters has no list.
+            ' Anything else has a return type or a Handles clause after the closing parenthesis.
             Try
                 '引数あり
-                If (Mid(strString, strString.Length, 1) = ")" And Mid(strString, strString.Length - 1, 2) <> "()") Or
-                    (Mid(strString, strString.Length - 1, 2) = "()" And InStr(strString, " Sub ") > 0) Then
+                If intB = strString.Length Then
                     ' The name keeps everything up to "(" plus a bare ")", and the parameters are
                     ' the text in between. Example: "Public Sub Foo(a As Integer, b As String)"
                     ' gives "Public Sub Foo()" with "a As Integer" and "b As String" once trimmed.
@@ -566,8 +578,8 @@ Public Class IsCheck
             End Try
 
             ' Parameter is still Nothing only when parsing above threw, for example on a
-            ' declaration with no "(" at all, where intB is 0 and Mid rejects it. The entry then
-            ' keeps its name and gets no parameter rows.
+            ' declaration with no parameter list, or one not closed on its line, where intB is 0
+            ' and Mid rejects it. The entry then keeps its name and gets no parameter rows.
             If objProcedureValue.Parameter Is Nothing Then objProcedureValue.Parameter = New String() {""}
             If Not objProcedureValue.Parameter Is Nothing Then
                 Dim intI As Integer

@@ -90,6 +90,7 @@ Public Class IsCheckTests
         Dim strReport As String = Report(
             "Public Class Shapes",
             "    Public Property Name As String",
+            "    Public Property Items As List(Of String)",
             "    Public Delegate Sub Handler(ByVal s As Object)",
             "    Public MustOverride Function Area() As Double",
             "    Public Sub Main",
@@ -104,6 +105,8 @@ Public Class IsCheckTests
             "    End Property",
             "    Public Function Bytes(ByVal intSize As Integer) As Byte()",
             "    End Function",
+            "    Public Function Names(ByVal a() As Integer) As List(Of String)",
+            "    End Function",
             "    Private Sub Form_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load",
             "    End Sub",
             "    Public Sub Empty()",
@@ -113,10 +116,11 @@ Public Class IsCheckTests
         Assert.Equal(Lines("[ FileName ] : Sample.vb") &
             Line & Lines("[ Class ]", " ■ Public Class Shapes") &
             Line & Lines("[ Variable ]", " ■ Private m_intLast As Integer") &
-            Line & Lines("[ Function ]", " ■ Public Function Bytes() As Byte()", "   > ByVal intSize As Integer", " ■ Public MustOverride Function Area() As Double") &
+            Line & Lines("[ Function ]", " ■ Public Function Bytes() As Byte()", "   > ByVal intSize As Integer",
+                         " ■ Public Function Names() As List(Of String)", "   > ByVal a() As Integer", " ■ Public MustOverride Function Area() As Double") &
             Line & Lines("[ Sub ]", " ■ Private Sub Form_Load() Handles MyBase.Load", "   > ByVal sender As Object", "   > ByVal e As EventArgs",
                          " ■ Public Delegate Sub Handler()", "   > ByVal s As Object", " ■ Public Sub Empty()", " ■ Public Sub Main", " ■ Public Sub Wide(ByVal a As Integer,") &
-            Line & Lines("[ Property ]", " ■ Public Property Name As String", " ■ Public ReadOnly Property Count As Integer"),
+            Line & Lines("[ Property ]", " ■ Public Property Items As List(Of String)", " ■ Public Property Name As String", " ■ Public ReadOnly Property Count As Integer"),
             strReport)
     End Sub
 End Class
