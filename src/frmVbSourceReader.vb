@@ -4,18 +4,18 @@ Imports System.Text
 Public Class frmVbSourceReader
 
     Private Sub cmdOpenFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpenFile.Click
-        Dim strFileName As String
+        Dim strSource As String
         If Me.OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim wkFiName As String
-            wkFiName = Me.OpenFileDialog1.FileName
-            If InStr(wkFiName, ".Designer.vb") = 0 Then
-                Me.lblFileName.Text = wkFiName
+            Dim wkFileName As String
+            wkFileName = Me.OpenFileDialog1.FileName
+            If InStr(wkFileName, ".Designer.vb") = 0 Then
+                Me.lblFileName.Text = wkFileName
                 Me.txtSource.Text = ""
                 Me.txtResult.Text = ""
-                strFileName = Me.mfnc_strOpenFile(wkFiName)
-                Me.txtSource.Text = strFileName
+                strSource = Me.mfnc_strOpenFile(wkFileName)
+                Me.txtSource.Text = strSource
                 Dim IsCheck As ZenvaVex.IsCheck
-                IsCheck = New ZenvaVex.IsCheck(wkFiName, strFileName.Split(vbCr))
+                IsCheck = New ZenvaVex.IsCheck(wkFileName, strSource.Split(vbCr))
                 Me.txtResult.Text = IsCheck.Result
             Else
                 Dim wkMsg As String = ""
