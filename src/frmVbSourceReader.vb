@@ -14,13 +14,9 @@ Public Class frmVbSourceReader
                 Me.txtResult.Text = ""
                 strSource = Me.mfnc_strOpenFile(wkFileName)
                 Me.txtSource.Text = strSource
-                Dim IsCheck As ZenvaVex.IsCheck
-                IsCheck = New ZenvaVex.IsCheck(wkFileName, strSource.Split(vbCr))
-                Me.txtResult.Text = IsCheck.Result
+                Me.txtResult.Text = New IsCheck(wkFileName, strSource.Split(vbCr)).Result
             Else
-                Dim wkMsg As String = ""
-                wkMsg = "デザイン定義ファイルは指定できません"
-                MsgBox(wkMsg, MsgBoxStyle.Critical, Me.Text)
+                MsgBox("デザイン定義ファイルは指定できません", MsgBoxStyle.Critical, Me.Text)
             End If
         End If
     End Sub
@@ -43,7 +39,7 @@ Public Class frmVbSourceReader
                 wkReader.Close()
             End If
         End Try
-        Return (strSource)
+        Return strSource
     End Function
 
 
