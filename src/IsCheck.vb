@@ -877,19 +877,19 @@ Public Class IsCheck
         Return blnFlag
     End Function
     Private Function IsEnum(ByVal strLineString As String) As Boolean
-        Dim blnFlag As Boolean = False, blnEndFlag As Boolean = False, blnStatusFlag As Boolean = False
+        Dim blnFlag As Boolean = False, blnOpenFlag As Boolean = False, blnStatusFlag As Boolean = False
         IsEnum = False
         Try
             If InStr(strLineString, " Enum ") > 0 And InStr(strLineString, """ Enum """) = 0 Then
-                blnEndFlag = False
+                blnOpenFlag = False
                 If InStr(strLineString, "End Enum") = 0 Then
                     ' A new Enum is opening. Its declaration line becomes EnumName, and its member
                     ' lines follow in the IsEnum state.
-                    blnEndFlag = True
+                    blnOpenFlag = True
                 Else
                     blnStatusFlag = True
                 End If
-                If blnEndFlag = True Then
+                If blnOpenFlag = True Then
                     If m_objFileInfo.EnumValue Is Nothing Then
                         ReDim m_objFileInfo.EnumValue(0)
                     Else
